@@ -130,9 +130,9 @@ Partial Class NS_NursingNotesSummaryPrint
                     ' Only the text before the first space of the culture-formatted value is kept,
                     ' which is the date part. A value like "5/3/2020 0:00:00" prints as
                     ' "5/3/2020".
-                    strtable = strtable & "<td padding-left: 10px;' >" & Server.HtmlEncode(Split(item("NursingNote_Date").ToString(), " ")(0)) & "</td>"
+                    strtable = strtable & "<td style='padding-left: 10px;' >" & Server.HtmlEncode(Split(item("NursingNote_Date").ToString(), " ")(0)) & "</td>"
                 Else
-                    strtable = strtable & "<td padding-left: 10px;' ></td>"
+                    strtable = strtable & "<td style='padding-left: 10px;' ></td>"
                 End If
 
                 If Not IsDBNull(item("Planof_Action")) Then
@@ -254,7 +254,7 @@ Partial Class NS_NursingNotesSummaryPrint
                 _FileData = _FileData.Replace("[Relation]", Server.HtmlEncode(_dtPatient.Rows(0)("KinRelation").ToString()))
             End If
             _FileData = _FileData.Replace("[SourceOfInromation]", Server.HtmlEncode(_dtPatient.Rows(0)("SourceOfInformation").ToString()))
-            _FileData = _FileData.Replace("[RegDate]", IIf(IsDBNull(_dtPatient.Rows(0)("PTD_DATE")), "", CDate(_dtPatient.Rows(0)("PTD_DATE")).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)))
+            _FileData = _FileData.Replace("[RegDate]", If(IsDBNull(_dtPatient.Rows(0)("PTD_DATE")), "", CDate(_dtPatient.Rows(0)("PTD_DATE")).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)))
 
             ' With the invariant culture, a print time of 14:05 shows as "02:05:00 PM".
             _FileData = _FileData.Replace("[PrintDate]", DateTime.Now.ToString("dd/MM/yyyy hh:mm:ss tt", CultureInfo.InvariantCulture))
