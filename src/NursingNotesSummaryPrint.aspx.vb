@@ -79,9 +79,11 @@ Partial Class NS_NursingNotesSummaryPrint
             Dim dtbAdmissDetails As DataTable = objIPConsultBll.Get_IPAdmissDetails(IP_NO)
             objcriteriaForLoadinganalysisofclinicnotesSectiontemplates.Add("DoCode", "=", Request("DoCode"), "")
             objDocDto = objDoctorBLL.Retrieve(objcriteriaForLoadinganalysisofclinicnotesSectiontemplates).ElementAtOrDefault(0)
-            filedata = filedata.Replace("[DoctorName]", Server.HtmlEncode(objDocDto.DocName.ToString()))
-            filedata = filedata.Replace("[DocQualification]", Server.HtmlEncode(objDocDto.DocQualification.ToString()))
-            filedata = filedata.Replace("[Speciality]", Server.HtmlEncode(objDocDto.Speciality.ToString()))
+            If Not objDocDto Is Nothing Then
+                filedata = filedata.Replace("[DoctorName]", Server.HtmlEncode(objDocDto.DocName.ToString()))
+                filedata = filedata.Replace("[DocQualification]", Server.HtmlEncode(objDocDto.DocQualification.ToString()))
+                filedata = filedata.Replace("[Speciality]", Server.HtmlEncode(objDocDto.Speciality.ToString()))
+            End If
             Dim strAdmitDate As String
             If Not dtbAdmissDetails Is Nothing Then
                 If dtbAdmissDetails.Rows.Count > 0 Then
@@ -98,9 +100,13 @@ Partial Class NS_NursingNotesSummaryPrint
             Dim strDisDate As String
             If Not dtbAdmissDetails Is Nothing Then
                 If dtbAdmissDetails.Rows.Count > 0 Then
-                    Dim dtDisDate As Date = CDate(dtbAdmissDetails.Rows(0)("IPD_DATE"))
-                    strDisDate = dtDisDate.ToString("dd/MM/yyyy hh:mm:ss tt")
-                    filedata = filedata.Replace("[AdmitDate]", strDisDate)
+                    ' An admission that is still open has no discharge date and prints it empty.
+                    strDisDate = ""
+                    If Not IsDBNull(dtbAdmissDetails.Rows(0)("IPD_DISDATE")) Then
+                        Dim dtDisDate As Date = CDate(dtbAdmissDetails.Rows(0)("IPD_DISDATE"))
+                        strDisDate = dtDisDate.ToString("dd/MM/yyyy hh:mm:ss tt")
+                    End If
+                    filedata = filedata.Replace("[DisDate]", strDisDate)
                 End If
             End If
             filedata = filedata.Replace("[Heading]", "Nursing Care Plan and Progress notes")
@@ -237,7 +243,7 @@ Partial Class NS_NursingNotesSummaryPrint
             End If
             _FileData = _FileData.Replace("[DOB]", strDOB)
             _FileData = _FileData.Replace("[Home]", Server.HtmlEncode(_dtPatient.Rows(0)("PTC_LOPHONE").ToString()))
-            _FileData = _FileData.Replace("[Work]", Server.HtmlEncode(_dtPatient.Rows(0)("PT_NO").ToString()))
+            _FileData = _FileData.Replace("[Work]", Server.HtmlEncode(_dtPatient.Rows(0)("PTC_OFFPHONE").ToString()))
             _FileData = _FileData.Replace("[Email]", Server.HtmlEncode(_dtPatient.Rows(0)("PTC_EMAIL").ToString()))
             _FileData = _FileData.Replace("[Mobile]", Server.HtmlEncode(_dtPatient.Rows(0)("PTC_MOBILE").ToString()))
             _FileData = _FileData.Replace("[Occupation]", Server.HtmlEncode(_dtPatient.Rows(0)("Occupation").ToString()))
@@ -263,15 +269,16 @@ Partial Class NS_NursingNotesSummaryPrint
         Dim objDocDto As New Cylaza.Sysatro.CAS.Core.DoctorDto
         Dim objDoctorBLL As New Cylaza.Sysatro.CAS.Domain.DoctorBLL
         Dim objCriteria As New Criteria
-        ' The doctor placeholders are filled only when DoCode is given. When no doctor matches,
-        ' ElementAtOrDefault yields Nothing, and the next line throws to the caller's catch.
+        ' The doctor placeholders are filled only when DoCode is given and a doctor matches it.
         If Len(Request("DoCode")) > 0 Then
             objCriteria.Add("DoCode", "=", Request("DoCode"), "")
             objDocDto = objDoctorBLL.Retrieve(objCriteria).ElementAtOrDefault(0)
-            _FileData = _FileData.Replace("[DoctorName]", Server.HtmlEncode(objDocDto.DocName.ToString()))
-            _FileData = _FileData.Replace("[DocQualification]", Server.HtmlEncode(objDocDto.DocQualification.ToString()))
-            _FileData = _FileData.Replace("[Speciality]", Server.HtmlEncode(objDocDto.Speciality.ToString()))
-            _FileData = _FileData.Replace("[Department]", "Department of " & Server.HtmlEncode(StrConv(objDocDto.DepartmentName.ToString(), VbStrConv.ProperCase)))
+            If Not objDocDto Is Nothing Then
+                _FileData = _FileData.Replace("[DoctorName]", Server.HtmlEncode(objDocDto.DocName.ToString()))
+                _FileData = _FileData.Replace("[DocQualification]", Server.HtmlEncode(objDocDto.DocQualification.ToString()))
+                _FileData = _FileData.Replace("[Speciality]", Server.HtmlEncode(objDocDto.Speciality.ToString()))
+                _FileData = _FileData.Replace("[Department]", "Department of " & Server.HtmlEncode(StrConv(objDocDto.DepartmentName.ToString(), VbStrConv.ProperCase)))
+            End If
         End If
         Return True
     End Function

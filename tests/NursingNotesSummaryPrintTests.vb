@@ -19,11 +19,13 @@ Public Class NursingNotesSummaryPrintTests
         Assert.Contains("Doctor: Dr. Asha Nair MD", page)
         Assert.Contains("Department of Cardiology", page)
         Assert.Contains("Admitted: 01/11/2026 09:15:00", page)
+        Assert.Contains("Discharged: 05/11/2026 11:00:00", page)
         Assert.Contains("by Sara Thomas", page)
         Assert.Contains("<td style='padding-left: 10px;' >", page)
         Dim first As Integer = page.IndexOf(">BP &lt;b&gt;140/90&lt;/b&gt;<")
         Assert.InRange(first, 0, page.IndexOf(">Stable<"))
         Assert.DoesNotContain("Second stay note", page)
+        Assert.Contains(">Stable<", Print("PT_NO=P1&IP_NO=IP1&DoCode=D9"))
     End Sub
 
     <Fact>
@@ -46,12 +48,12 @@ Public Class NursingNotesSummaryPrintTests
     Public Sub LogsAFailingStepAndShowsOnlyTheTitle()
         Dim log As String = IO.Path.Combine(AppContext.BaseDirectory, "../../../../src/App_Data/ErrorLog.txt")
         Dim before As Long = If(IO.File.Exists(log), New IO.FileInfo(log).Length, 0)
-        Dim page As String = Print("PT_NO=P1&IP_NO=IP1")
+        Dim page As String = Print("PT_NO=P2")
         Assert.Contains("Nursing Care Plan and Progress notes</span>", page)
         Assert.Contains("<div id=""Div_Entry""></div>", page)
         Dim entry As String = IO.File.ReadAllText(log).Substring(CInt(before))
         Assert.Contains("Method : LoadNursingNotesInfo", entry)
-        Assert.Contains("NullReferenceException", entry)
+        Assert.Contains("IndexOutOfRangeException", entry)
     End Sub
 
     <Fact>
