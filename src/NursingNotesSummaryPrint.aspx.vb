@@ -63,7 +63,7 @@ Partial Class NS_NursingNotesSummaryPrint
             Dim objIPConsultBll As New IPConsultBLL
             Dim objDocDto As New Cylaza.Sysatro.CAS.Core.DoctorDto
             Dim objDoctorBLL As New Cylaza.Sysatro.CAS.Domain.DoctorBLL
-            Dim objcriteriaForLoadinganalysisofclinicnotesSectiontemplates As New Criteria
+            Dim objCriteria As New Criteria
             ' Request(...) searches the query string, form, cookies and server variables, and its
             ' key lookup ignores case, so "Pt_No", "pt_no" and "PT_NO" all read the same value.
             If Request("IP_NO") Is Nothing Then
@@ -77,8 +77,8 @@ Partial Class NS_NursingNotesSummaryPrint
             End If
             objIPConsultDto = objIPConsultBll.GetIPConsultation(IP_NO, Request("pt_no"), Request("DoCode"), dateResult, "", "", Nothing)
             Dim dtbAdmissDetails As DataTable = objIPConsultBll.Get_IPAdmissDetails(IP_NO)
-            objcriteriaForLoadinganalysisofclinicnotesSectiontemplates.Add("DoCode", "=", Request("DoCode"), "")
-            objDocDto = objDoctorBLL.Retrieve(objcriteriaForLoadinganalysisofclinicnotesSectiontemplates).ElementAtOrDefault(0)
+            objCriteria.Add("DoCode", "=", Request("DoCode"), "")
+            objDocDto = objDoctorBLL.Retrieve(objCriteria).ElementAtOrDefault(0)
             If Not objDocDto Is Nothing Then
                 filedata = filedata.Replace("[DoctorName]", Server.HtmlEncode(objDocDto.DocName.ToString()))
                 filedata = filedata.Replace("[DocQualification]", Server.HtmlEncode(objDocDto.DocQualification.ToString()))
