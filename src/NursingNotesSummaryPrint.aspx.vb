@@ -30,13 +30,8 @@ Partial Class NS_NursingNotesSummaryPrint
         Dim resultNursingNotes As New DataTable()
         Dim filedata As String = ""
         dateResult = Date.Now
-        Dim strReg As String = ""
-        Dim IPPackageNo As String = ""
         Dim IP_NO As String
         Dim objGenFunctionBLL As New GenFunction()
-        Dim strFile As String = ""
-        Dim builder As New System.Text.StringBuilder()
-        builder.Append("")
         Try
             ' The title is set before any file or database work, so it still shows when a later
             ' step throws and the page body stays empty.
@@ -112,8 +107,6 @@ Partial Class NS_NursingNotesSummaryPrint
             filedata = filedata.Replace("[Heading]", "Nursing Care Plan and Progress notes")
             resultNursingNotes = objNursingNotesBLL.GetNursingNotes(IP_NO, Nothing, "")
 
-            Dim intCount As Integer = 0
-            Dim _appsettings As New AppSettings
             Dim strtable As String = ""
 
 
