@@ -22,7 +22,7 @@ Partial Class NS_NursingNotesSummaryPrint
     End Sub
 
 
-    Private Function LoadNursingNotesInfo() As String
+    Private Sub LoadNursingNotesInfo()
         Dim objNursingNotesBLL As New Cylaza.Sysatro.CAS.Domain.IPNursingNotesBLL
         Dim inPatientBLL As New InPatientBLL
         Dim dtbPatientAdmissionsList As New DataTable
@@ -177,7 +177,7 @@ Partial Class NS_NursingNotesSummaryPrint
             Dim objGen As New GenFunction
             objGen.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Matching is case-sensitive, and any unlisted code, including an empty one, is returned as
