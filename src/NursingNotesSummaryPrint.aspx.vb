@@ -4,8 +4,8 @@ Imports System.Security
 Imports System.Data
 Imports System.Globalization
 Imports Cylaza.Sysatro.CAS.Domain
-Imports CylaZa.Sysatro.CAS.SqlDataLayer
-Imports CylaZa.Sysatro.CAS.Core
+Imports Cylaza.Sysatro.CAS.SqlDataLayer
+Imports Cylaza.Sysatro.CAS.Core
 
 
 Partial Class NS_NursingNotesSummaryPrint

@@ -1,4 +1,4 @@
-Namespace CylaZa.Sysatro.CAS.Core
+Namespace Cylaza.Sysatro.CAS.Core
 
     ''' <summary>
     ''' The settings of Web.config that the data layer reads.

@@ -1,4 +1,4 @@
-Namespace CylaZa.Sysatro.CAS.Core
+Namespace Cylaza.Sysatro.CAS.Core
 
     ''' <summary>
     ''' Conditions of a query, joined with AND. The data layer writes each one as

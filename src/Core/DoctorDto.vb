@@ -1,4 +1,4 @@
-Namespace CylaZa.Sysatro.CAS.Core
+Namespace Cylaza.Sysatro.CAS.Core
 
     Public Class DoctorDto
         Public Property DocName As String

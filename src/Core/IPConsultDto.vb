@@ -1,4 +1,4 @@
-Namespace CylaZa.Sysatro.CAS.Core
+Namespace Cylaza.Sysatro.CAS.Core
 
     ''' <summary>
     ''' An in-patient consultation. The page reads none of its details, so it carries none.

@@ -1,5 +1,5 @@
-Imports CylaZa.Sysatro.CAS.Core
-Imports CylaZa.Sysatro.CAS.SqlDataLayer
+Imports Cylaza.Sysatro.CAS.Core
+Imports Cylaza.Sysatro.CAS.SqlDataLayer
 
 Namespace Cylaza.Sysatro.CAS.Domain
 

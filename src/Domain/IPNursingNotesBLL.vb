@@ -1,4 +1,4 @@
-Imports CylaZa.Sysatro.CAS.SqlDataLayer
+Imports Cylaza.Sysatro.CAS.SqlDataLayer
 
 Namespace Cylaza.Sysatro.CAS.Domain
 

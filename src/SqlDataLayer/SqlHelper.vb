@@ -1,7 +1,7 @@
 Imports Mono.Data.Sqlite
-Imports CylaZa.Sysatro.CAS.Core
+Imports Cylaza.Sysatro.CAS.Core
 
-Namespace CylaZa.Sysatro.CAS.SqlDataLayer
+Namespace Cylaza.Sysatro.CAS.SqlDataLayer
 
     ''' <summary>
     ''' Runs SQL on the database of the connection string "CAS" and returns the rows. Values are
