@@ -75,9 +75,9 @@ Partial Class NS_NursingNotesSummaryPrint
             objCriteria.Add("DoCode", "=", Request("DoCode"), "")
             objDocDto = objDoctorBLL.Retrieve(objCriteria).ElementAtOrDefault(0)
             If Not objDocDto Is Nothing Then
-                filedata = filedata.Replace("[DoctorName]", Server.HtmlEncode(objDocDto.DocName.ToString()))
-                filedata = filedata.Replace("[DocQualification]", Server.HtmlEncode(objDocDto.DocQualification.ToString()))
-                filedata = filedata.Replace("[Speciality]", Server.HtmlEncode(objDocDto.Speciality.ToString()))
+                filedata = filedata.Replace("[DoctorName]", Server.HtmlEncode(objDocDto.DocName))
+                filedata = filedata.Replace("[DocQualification]", Server.HtmlEncode(objDocDto.DocQualification))
+                filedata = filedata.Replace("[Speciality]", Server.HtmlEncode(objDocDto.Speciality))
             End If
             Dim strAdmitDate As String
             If Not dtbAdmissDetails Is Nothing Then
@@ -267,10 +267,10 @@ Partial Class NS_NursingNotesSummaryPrint
             objCriteria.Add("DoCode", "=", Request("DoCode"), "")
             objDocDto = objDoctorBLL.Retrieve(objCriteria).ElementAtOrDefault(0)
             If Not objDocDto Is Nothing Then
-                _FileData = _FileData.Replace("[DoctorName]", Server.HtmlEncode(objDocDto.DocName.ToString()))
-                _FileData = _FileData.Replace("[DocQualification]", Server.HtmlEncode(objDocDto.DocQualification.ToString()))
-                _FileData = _FileData.Replace("[Speciality]", Server.HtmlEncode(objDocDto.Speciality.ToString()))
-                _FileData = _FileData.Replace("[Department]", "Department of " & Server.HtmlEncode(StrConv(objDocDto.DepartmentName.ToString(), VbStrConv.ProperCase)))
+                _FileData = _FileData.Replace("[DoctorName]", Server.HtmlEncode(objDocDto.DocName))
+                _FileData = _FileData.Replace("[DocQualification]", Server.HtmlEncode(objDocDto.DocQualification))
+                _FileData = _FileData.Replace("[Speciality]", Server.HtmlEncode(objDocDto.Speciality))
+                _FileData = _FileData.Replace("[Department]", "Department of " & Server.HtmlEncode(StrConv(objDocDto.DepartmentName, VbStrConv.ProperCase)))
             End If
         End If
         Return True
